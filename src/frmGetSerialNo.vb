@@ -140,8 +140,8 @@ FindNext:
                 frmMain = New SecurityUpdateTool.frmMain
                 ' The temp file is named after the rebuilt serial, so a key whose serial has no
                 ' matching file lands in the mismatch message.
-                objReader = My.Computer.FileSystem.OpenTextFileReader(System.IO.Path.GetTempPath & m_NewSerialNo & ".dat")
                 Try
+                    objReader = My.Computer.FileSystem.OpenTextFileReader(System.IO.Path.GetTempPath & m_NewSerialNo & ".dat")
                     objReader.ReadLine()
                     objReader.ReadLine()
                     objReader.ReadLine()
