@@ -4,10 +4,10 @@
 ' A word not listed reads 0; a write stores the word back into the file. Without the variable the
 ' driver counts as missing.
 Public Class Superpro
-    Public Const SUCCESS As Integer = 0
-    Public Const DRIVER_MISSING As Integer = 1
-    Public Const NO_UNIT As Integer = 2
-    Public Const NOT_FORMATTED As Integer = 3
+    Private Const SUCCESS As Integer = 0
+    Private Const DRIVER_MISSING As Integer = 1
+    Private Const NO_UNIT As Integer = 2
+    Private Const NOT_FORMATTED As Integer = 3
 
     Public Shared packet As Byte()
 
