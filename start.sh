@@ -13,5 +13,5 @@ if [ ! -f "$folders/values.xml" ]; then
 fi
 export PATH="$PWD/stubs/mail:$PATH" MONO_IOMAP=all SUPERPRO_KEYS="${SUPERPRO_KEYS:-$PWD/key.txt}"
 exe=src/bin/Debug/net48/SecurityUpdateTool.exe
-if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a -s "-screen 0 1024x768x24" mono "$exe"; fi
+if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a -s "-noreset -screen 0 1024x768x24" mono "$exe"; fi
 exec mono "$exe"

@@ -79,7 +79,7 @@ Public NotInheritable Class AppRun
             If id IsNot Nothing Then Return id
             Thread.Sleep(200)
         Next
-        Throw New TimeoutException($"no {kind} window")
+        Throw New TimeoutException($"no {kind} window; ended: {proc.HasExited}; windows: {Xdotool("search --onlyvisible --name .")}")
     End Function
 
     ''' <summary>Types each field into the window in tab order, with a Tab after each, then presses
