@@ -380,6 +380,21 @@ ReadFailed:
             ' Search for first SuperPro key with matching DevID on parallel or USB port.
             StVal = Superpro.RNBOsproFindFirstUnit(Superpro.packet, DevID)
 
+            ' Passes over the keys that Load passes over, so the words go to the key it selected.
+            Addr = 8
+            Do While StVal = SP_SUCCESS
+                StVal = Superpro.RNBOsproRead(Superpro.packet, Addr, Data1)
+                If StVal <> SP_SUCCESS Or Data1 <> &H4D57 Then Exit Do
+                StVal = Superpro.RNBOsproFindNextUnit(Superpro.packet)
+            Loop
+            If StVal <> SP_SUCCESS Then
+                Call MsgBox("セキュリティが正常に読めません。" & vbCrLf & _
+                            "正しいセキュリティを接続して本プログラムを再起動して下さい。", _
+                             MsgBoxStyle.Critical, _
+                             "Security Update Tool for Spirit2017")
+                End
+            End If
+
             ' The date is split over two words. For 20170315, word 54 gets 2017 and word 55 gets
             ' "0315", read as 315.
             Dim dt As String

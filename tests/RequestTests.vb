@@ -49,6 +49,16 @@ Public Class RequestTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RequestWritesTheKeyThatLoadSelected()
+        Using run As New AppRun("A00A 8=19799" & vbLf & "A00A 8=3")
+            run.Request(Fields.Concat({""}).ToArray())
+            Dim keys = File.ReadAllLines(run.KeyFile)
+            Assert.Equal("A00A 8=19799", keys(0))
+            Assert.Contains(" 38=42 ", keys(1))
+        End Using
+    End Sub
+
     <Theory>
     <InlineData("042", "MSK15U0123")>
     <InlineData("00a2", "MSK15U0123")>
