@@ -4,7 +4,7 @@
 ' hand it to the mail program.
 Public Class Process
     Public Shared Function Start(ByVal url As String) As System.Diagnostics.Process
-        Dim info As New System.Diagnostics.ProcessStartInfo("xdg-open", """" & url.Replace("""", """") & """")
+        Dim info As New System.Diagnostics.ProcessStartInfo("xdg-open", """" & url & """")
         info.UseShellExecute = False
         Return System.Diagnostics.Process.Start(info)
     End Function
