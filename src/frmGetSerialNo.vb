@@ -42,8 +42,6 @@ Public Class frmGetSerialNo
 
     Private Sub frmGetSerialNo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim dkey As Boolean = False
-        Dim fname As String
         Dim objReader As System.IO.StreamReader
         Dim frmMain As SecurityUpdateTool.frmMain
 
@@ -55,7 +53,6 @@ Public Class frmGetSerialNo
 
 
         If StVal > 0 Then
-            dkey = True
             Call MsgBox("センチネルドライバが正しくインストールされていません。セットアップを再度実行してください。", _
                         MsgBoxStyle.Critical, _
                         "Security Update Tool for Spirit2017")
