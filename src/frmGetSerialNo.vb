@@ -396,7 +396,7 @@ ReadFailed:
             ' "0315", read as 315.
             Dim dt As String
             dt = Format(Now, "yyyyMMdd")
-            Data1 = CInt(DateTime.Now.Year.ToString)
+            Data1 = DateTime.Now.Year
             Data2 = CInt(dt.Substring(Len(dt) - 4, 4))
 
             ' Word 54 is written first. If a later write fails, the process ends with the earlier
